@@ -17,6 +17,7 @@ Partial Public Class Form1
             acbm = GetScalar("select [报名表名] from bmtb where [当前]=1")
             disp()
             StatusStrip1.Items.Item(0).Text = "当前表：" & acbm & Space(10)
+            Texbt.Text = acbm
             gridlr()
             getable("select * from " & actable)
             Che2.Enabled = False
@@ -358,7 +359,7 @@ Partial Public Class Form1
                 ' name stays inside the brackets. The list is rebuilt on every drop-down, so it
                 ' always shows the table's current distinct values.
                 Dim sqlstr As String = "SELECT DISTINCT [" & Grid2.Cell(e.Row, 1).Text.Trim.Replace("]", "]]") & "] from " & actable
-                Dim drd As OleDb.OleDbDataReader = GetReader(sqlstr)
+                Dim drd As Mono.Data.Sqlite.SqliteDataReader = GetReader(sqlstr)
                 Do While drd.Read()
                     .Add(drd(0))
                 Loop

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 Imports System.IO
 Imports System.Drawing.Imaging
 Partial Public Class Form1
@@ -341,7 +341,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub savezpset(ByVal b As Integer)
 
-        Dim RDread As OleDbDataReader
+        Dim RDread As SqliteDataReader
         Dim rs As Integer
         Dim str1 As String
         Dim tadmb As String
@@ -553,10 +553,10 @@ Partial Public Class Form1
     ''' chosen folder, then drops setable and bmtb from the copy.
     ''' </summary>
     Private Sub dbcopy()
-        Dim mycXS As OleDbCommand
+        Dim mycXS As SqliteCommand
         Dim myadd, bmurl, myxtb, myotb As String
         Dim SQLstr As String
-        Dim cXS As OleDbConnection
+        Dim cXS As SqliteConnection
         myxtb = "" '原来的数据库
         myotb = "" '后来的数据库
         myadd = ""
@@ -580,17 +580,17 @@ Partial Public Class Form1
             ' the export without a message.
             File.Copy(myxtb, myotb)
             SQLstr = ""
-            bmurl = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & myotb
-            cXS = New OleDbConnection(bmurl)
+            bmurl = "Data Source=" & myotb
+            cXS = New SqliteConnection(bmurl)
 
             cXS.Open()
 
             myadd = "Drop table setable"
-            mycXS = New OleDbCommand(myadd, cXS)
+            mycXS = New SqliteCommand(myadd, cXS)
             Dim iaa As Integer = mycXS.ExecuteNonQuery
 
             myadd = "Drop table bmtb"
-            mycXS = New OleDbCommand(myadd, cXS)
+            mycXS = New SqliteCommand(myadd, cXS)
             iaa = mycXS.ExecuteNonQuery
 
             cXS.Close()

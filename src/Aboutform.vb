@@ -1,0 +1,3 @@
+Public Class Aboutform
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormXjtable
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class ZhuceForm
+    Inherits System.Windows.Forms.Form
+End Class
