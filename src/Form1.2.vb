@@ -130,7 +130,7 @@ Partial Public Class Form1
                 Else
                     ' Without stamped text the captured temp.jpg is copied as it is instead of
                     ' saving the displayed bitmap.
-                    File.Copy(Application.StartupPath & "\temp.jpg", mypathfile)
+                    File.Copy(Application.StartupPath & Path.DirectorySeparatorChar & "temp.jpg", mypathfile)
                 End If
             Else
                 Picsave.Image.Save(mypathfile)
@@ -191,8 +191,8 @@ Partial Public Class Form1
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         cap.STARTCAPTURE()
-        cap.SAVETODEFAULTLOCAL(Application.StartupPath & "\temp.jpg")
-        Dim oldbm As New Bitmap(Application.StartupPath & "\temp.jpg")
+        cap.SAVETODEFAULTLOCAL(Application.StartupPath & Path.DirectorySeparatorChar & "temp.jpg")
+        Dim oldbm As New Bitmap(Application.StartupPath & Path.DirectorySeparatorChar & "temp.jpg")
         ' Drawing into a new 24bpp bitmap lets text be stamped even when the captured file has an
         ' indexed pixel format, which Graphics.FromImage does not accept.
         Dim bm As New Bitmap(oldbm.Width, oldbm.Height, PixelFormat.Format24bppRgb)

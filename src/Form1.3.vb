@@ -51,8 +51,8 @@ Partial Public Class Form1
         End If
         ' A trailing backslash is added so folder parts and the file name append cleanly; "D:\pic"
         ' becomes "D:\pic\".
-        If fdir.Substring(fdir.Length - 1, 1) <> "\" Then
-            fdir += "\"
+        If fdir.Substring(fdir.Length - 1, 1) <> Path.DirectorySeparatorChar Then
+            fdir += Path.DirectorySeparatorChar
         End If
         mypath = fdir 'mypath 为照片保存目录
         If Rad1.Checked Then
@@ -62,14 +62,14 @@ Partial Public Class Form1
             If Cheml1.Checked And Comml1.Enabled Then
                 If Comml1.SelectedIndex < 0 Then
                 End If
-                fdir1 = Grid1.Cell(r, Comml1.SelectedIndex + 2).Text.Trim + "\"
+                fdir1 = Grid1.Cell(r, Comml1.SelectedIndex + 2).Text.Trim + Path.DirectorySeparatorChar
                 mypath += fdir1
                 ' The second folder level is only added inside the first, so it has no effect
                 ' unless the first level is on.
                 If Cheml2.Checked And Comml2.Enabled Then
                     If Comml2.SelectedIndex < 0 Then
                     End If
-                    fdir2 = Grid1.Cell(r, Comml2.SelectedIndex + 2).Text.Trim + "\"
+                    fdir2 = Grid1.Cell(r, Comml2.SelectedIndex + 2).Text.Trim + Path.DirectorySeparatorChar
                     mypath += fdir2
                 End If
 
@@ -257,7 +257,7 @@ Partial Public Class Form1
     Private Sub HelpMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpMenu.Click
         Dim helpadd As String
         helpadd = Application.StartupPath
-        If helpadd.Last <> "\" Then helpadd += "\"
+        If helpadd.Last <> Path.DirectorySeparatorChar Then helpadd += Path.DirectorySeparatorChar
         System.Diagnostics.Process.Start(helpadd + "xxcjhelp.chm")
 
 
@@ -511,8 +511,8 @@ Partial Public Class Form1
             Else
                 Dim addphot As String
                 addphot = Application.StartupPath
-                If addphot.Last <> "\" Then
-                    addphot += "\"
+                If addphot.Last <> Path.DirectorySeparatorChar Then
+                    addphot += Path.DirectorySeparatorChar
                 End If
                 Picold.Image = Image.FromFile(addphot.Trim + "nopho.jpg")
             End If
@@ -561,14 +561,14 @@ Partial Public Class Form1
         myotb = "" '后来的数据库
         myadd = ""
         myadd = Application.StartupPath
-        If myadd.Last <> "\" Then myadd += "\"
+        If myadd.Last <> Path.DirectorySeparatorChar Then myadd += Path.DirectorySeparatorChar
         myxtb = myadd & "bmzxdb.MDB"
 
         dailog.ShowDialog()
 
         If dailog.SelectedPath <> "" Then
             myotb = dailog.SelectedPath
-            If myotb.Last <> "\" Then myotb += "\"
+            If myotb.Last <> Path.DirectorySeparatorChar Then myotb += Path.DirectorySeparatorChar
             myotb += "mybmdb.MDB"
         End If
 
