@@ -114,14 +114,16 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub sxset()
         sxtable = actable
+        Dim drd As Mono.Data.Sqlite.SqliteDataReader = GetReader("select * from " & actable & " where 1=0")
         For Each cb As ComboBox In New ComboBox() {Comxm1, Comxm2, Comxm3, Comtj}
             cb.Items.Clear()
             cb.Text = ""
             If cb IsNot Comtj Then cb.DropDownStyle = ComboBoxStyle.DropDownList
-            For i As Integer = 1 To Grid1.Cols - 1
-                cb.Items.Add(Grid1.Cell(0, i).Text)
+            For i As Integer = 0 To drd.FieldCount - 1
+                cb.Items.Add(drd.GetName(i))
             Next
         Next
+        disp()
         For Each cb As ComboBox In New ComboBox() {Comgx1, Comgx2, Comgx3}
             cb.Items.Clear()
             cb.DropDownStyle = ComboBoxStyle.DropDownList

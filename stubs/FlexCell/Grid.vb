@@ -398,6 +398,11 @@ Namespace FlexCell
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ' Every character typed on the grid is input for its cells, not a menu's mnemonic.
+        Protected Overrides Function IsInputChar(charCode As Char) As Boolean
+            Return True
+        End Function
+
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             _keyRow = ActiveRow
