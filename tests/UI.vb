@@ -33,6 +33,13 @@ Public Module UI
             t.IsBackground = True
             t.Start()
             ready.WaitOne()
+            ' The forms go before the process ends, so no finalizer of theirs runs after the display is gone.
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() host.Invoke(Sub()
+                                                                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                                                     f.Dispose()
+                                                                                 Next
+                                                                                 Application.ExitThread()
+                                                                             End Sub)
         End If
         Dim err As Exception = Nothing
         host.Invoke(Sub()
