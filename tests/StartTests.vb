@@ -28,7 +28,7 @@ Public Class StartTests
         Run(Sub()
                 Main.Width = 900
                 Main.Height = 650
-                Main.Close()
+                Main.退出XToolStripMenuItem.PerformClick()
             End Sub)
         Start()
         Run(Sub() Assert.Equal(New Drawing.Size(900, 650), Main.Size))
