@@ -214,7 +214,7 @@ Partial Class Formcard
         Me.Pic.Location = New System.Drawing.Point(340, 42)
         Me.Pic.Name = "Pic"
         Me.Pic.Size = New System.Drawing.Size(109, 136)
-        Me.Pic.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.Pic.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Normal
         Me.Pic.TabIndex = 25
         Me.Pic.TabStop = False
         '
