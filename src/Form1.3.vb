@@ -245,7 +245,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TositeMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TositeMenu.Click
-        System.Diagnostics.Process.Start("http://www.photo-capture.example")
+        ' Mono 6.8's Process.Start hands a file or address to no opener (it throws Win32Exception), so
+        ' the desktop's opener xdg-open is started by name; a path is quoted, as it may hold spaces.
+        System.Diagnostics.Process.Start("xdg-open", "http://www.photo-capture.example")
     End Sub
 
 
@@ -258,7 +260,7 @@ Partial Public Class Form1
         Dim helpadd As String
         helpadd = Application.StartupPath
         If helpadd.Last <> Path.DirectorySeparatorChar Then helpadd += Path.DirectorySeparatorChar
-        System.Diagnostics.Process.Start(helpadd + "xxcjhelp.chm")
+        System.Diagnostics.Process.Start("xdg-open", """" + helpadd + "xxcjhelp.chm""")
 
 
     End Sub
