@@ -16,6 +16,8 @@ Public Module UI
     Public Messages As New List(Of String)
     ''' <summary>The answers the next message boxes get; OK or Yes when empty.</summary>
     Public Answers As New Queue(Of DialogResult)
+    ''' <summary>The paths the next file or folder dialogs get, each then answered OK.</summary>
+    Public Paths As New Queue(Of String)
 
     Public Sub Run(ByVal act As Action)
         If host Is Nothing Then
@@ -50,6 +52,18 @@ Public Module UI
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+            ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Paths.Count > 0 Then
+                ' Mono's file and folder dialogs: fill in the path and press OK.
+                Dim d As Object = f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                Dim t As Type = If(TypeOf d Is FileDialog, GetType(FileDialog), d.GetType())
+                Dim field = Function(n As String) t.GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)
+                If TypeOf d Is FileDialog Then
+                    field("fileNameComboBox").Text = Paths.Dequeue()
+                    field("openSaveButton").PerformClick()
+                Else
+                    d.SelectedPath = Paths.Dequeue()
+                    field("okButton").PerformClick()
+                End If
             End If
         Next
     End Sub
