@@ -152,7 +152,7 @@ Partial Public Class Form1
             If rac < lrow Then
                 rac = rac + 1
                 getfilepath(rac)
-                getfilepath(rac)
+                getzptext(rac)
             Else
                 MsgBox("已经照到表中的最后一行了！")
             End If

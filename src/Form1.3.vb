@@ -170,6 +170,55 @@ Partial Public Class Form1
         Call getfilepath(rac)
     End Sub
 
+    Private Sub Rad1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Rad1.CheckedChanged
+        '从数据表获取：目录和文件名可选；手工输入：只用 Texfile
+        Dim yz As Boolean = Rad1.Checked
+        Cheml1.Enabled = yz
+        Cheml2.Enabled = yz
+        Comml1.Enabled = yz And Cheml1.Checked
+        Comml2.Enabled = yz And Cheml2.Checked
+        Comf1.Enabled = yz
+        Cheand1.Enabled = yz
+        Comf2.Enabled = yz And Cheand1.Checked
+        Texfile.Enabled = Not yz
+        Call getfilepath(rac)
+    End Sub
+
+    Private Sub Cheml1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cheml1.CheckedChanged
+        Comml1.Enabled = Cheml1.Checked
+        Call getfilepath(rac)
+    End Sub
+
+    Private Sub Cheml2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cheml2.CheckedChanged
+        Comml2.Enabled = Cheml2.Checked
+        Call getfilepath(rac)
+    End Sub
+
+    Private Sub Cheand1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cheand1.CheckedChanged
+        Comf2.Enabled = Cheand1.Checked
+        Call getfilepath(rac)
+    End Sub
+
+    Private Sub Cheand2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cheand2.CheckedChanged
+        Texqbm.Visible = Cheand2.Checked
+        Call getfilepath(rac)
+    End Sub
+
+    Private Sub Butll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butll.Click
+        If dailog.ShowDialog() = DialogResult.OK Then
+            Texml.Text = dailog.SelectedPath
+        End If
+    End Sub
+
+    Private Sub Picsave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Picsave.Click
+        '照片按 Zoom 显示：把点击处换算成照片上的像素，作为文字的左边距和上边距
+        Dim p As Point = CType(e, MouseEventArgs).Location
+        Dim img As Image = Picsave.Image
+        Dim bl As Single = Math.Min(Picsave.Width / img.Width, Picsave.Height / img.Height)
+        Texleft.Text = Int((p.X - (Picsave.Width - img.Width * bl) / 2) / bl)
+        Textop.Text = Int((p.Y - (Picsave.Height - img.Height * bl) / 2) / bl)
+    End Sub
+
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' The camera is stopped first and its errors are ignored, so the window size below is
@@ -477,10 +526,10 @@ Partial Public Class Form1
 
         If MsgBox(xqr, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             With Grid1
-                ' Rows 1 to Rows - 2 are checked, and row 0 is the header. Each call overwrites
+                ' Rows 1 to Rows - 1 are checked, and row 0 is the header. Each call overwrites
                 ' mypath, finame and mypathfile, so afterwards they and the status bar describe
                 ' the last checked row.
-                For rowc = 1 To .Rows - 2
+                For rowc = 1 To .Rows - 1
                     Call getfilepath(rowc)
                     If File.Exists(mypathfile) Then
                         .Cell(rowc, 2).ForeColor = Color.Blue
