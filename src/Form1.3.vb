@@ -295,7 +295,7 @@ Partial Public Class Form1
 
     Private Sub TositeMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TositeMenu.Click
         ' Mono 6.8's Process.Start hands a file or address to no opener (it throws Win32Exception), so
-        ' the desktop's opener xdg-open is started by name; a path is quoted, as it may hold spaces.
+        ' the desktop's opener xdg-open is started by name.
         System.Diagnostics.Process.Start("xdg-open", "http://www.photo-capture.example")
     End Sub
 
@@ -309,6 +309,7 @@ Partial Public Class Form1
         Dim helpadd As String
         helpadd = Application.StartupPath
         If helpadd.Last <> Path.DirectorySeparatorChar Then helpadd += Path.DirectorySeparatorChar
+        ' As in TositeMenu, xdg-open is started by name; the path is quoted, as it may hold spaces.
         System.Diagnostics.Process.Start("xdg-open", """" + helpadd + "xxcjhelp.chm""")
 
 
