@@ -237,7 +237,7 @@ Partial Public Class Form1
         Try
             If Comm Then
                 Try
-                    Dim yz = CloseComm()
+                    Dim yz = CloseComm(CommPort)
                 Catch ex As Exception
 
                 End Try

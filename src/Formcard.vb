@@ -15,7 +15,7 @@ Public Class Formcard
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         If Comm Then
             Try
-                Dim ret As Object = CloseComm()
+                Dim ret As Object = CloseComm(CommPort)
                 InitCommand.Enabled = False
                 Button2.Enabled = False
                 Button1.Enabled = True
@@ -30,6 +30,7 @@ Public Class Formcard
         For i As Object = 1001 To 1016 Step 1
             If InitComm(CInt(i)) Then
                 Comm = True
+                CommPort = CInt(i)
                 StateLabel.Text = "成功打开端口！"
                 Exit For
             End If

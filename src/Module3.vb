@@ -1,6 +1,8 @@
 Module Module3
 
     Public Comm As Boolean
+    ''' <summary>The port that comin opened; CloseComm takes it back.</summary>
+    Public CommPort As Integer
 #Region "SdtAPI"
     Public Declare Ansi Function InitComm Lib "Sdtapi.dll" (ByVal iPort As Integer) As Integer
     Public Declare Ansi Function CloseComm Lib "Sdtapi.dll" (ByVal iPort As Integer) As Integer

@@ -34,7 +34,7 @@ Public Class CardTests
                 Assert.True(Card.InitCommand.Enabled And Card.Button2.Enabled And Not Card.Button1.Enabled)
                 Card.Button2.PerformClick()
                 Assert.True(Card.Button1.Enabled And Not Card.InitCommand.Enabled And Not Card.Button2.Enabled)
-                Assert.Equal(0, CloseComm())
+                Assert.Equal(0, CloseComm(1001))
                 Assert.Empty(Messages)
             End Sub)
     End Sub
@@ -116,7 +116,7 @@ Public Class CardTests
         Run(Sub()
                 Card.Button1.PerformClick()
                 Main.Close()
-                Assert.Equal(0, CloseComm())
+                Assert.Equal(0, CloseComm(1001))
             End Sub)
     End Sub
 End Class

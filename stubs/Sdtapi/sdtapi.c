@@ -26,14 +26,15 @@ int InitComm(int port)
     struct stat st;
     if (port != 1001 || !dir || stat(dir, &st) != 0 || !S_ISDIR(st.st_mode))
         return 0;
-    port_open = 1;
+    port_open = port;
     return 1;
 }
 
-int CloseComm(void)
+int CloseComm(int port)
 {
-    int was = port_open;
-    port_open = 0;
+    int was = port_open != 0 && port == port_open;
+    if (was)
+        port_open = 0;
     return was;
 }
 
