@@ -107,6 +107,8 @@ Partial Public Class Form1
         Else
             h = hht
         End If
+        img.Dispose()
+        fp.Dispose()
 
     End Sub
 
@@ -208,6 +210,7 @@ Partial Public Class Form1
                 ' DrawString takes x then y, so Texleft gives the horizontal offset and Textop the
                 ' vertical one.
                 g.DrawString(zptext, f, b, y, x)
+                b.Dispose()
             End If
         Else
             ' The text block starts three quarters of the way down, e.g. reh = 480 gives 360; each
@@ -222,7 +225,10 @@ Partial Public Class Form1
             g.DrawString(strReg1, f, b, x, w)
             g.DrawString(strReg2, f, b, x, w + f.Height)
             g.DrawString(strReg3, f, b, x, w + f.Height * 2)
+            f.Dispose()
+            b.Dispose()
         End If
+        If Picsave.Image IsNot Nothing Then Picsave.Image.Dispose()
         Picsave.Image = bm
         g.Dispose()
         Button5.Enabled = False

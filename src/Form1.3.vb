@@ -556,7 +556,13 @@ Partial Public Class Form1
             If File.Exists(oldfphat) Then
                 If oldfphat <> "" Then
                     Dim fs1 As FileStream = New FileStream(oldfphat, FileMode.Open, FileAccess.Read)
-                    Picold.Image = Image.FromStream(fs1)
+                    ' An image from a stream needs the stream while it lives, so Picold gets a copy
+                    ' and both are released, leaving the file free.
+                    Dim img1 As Image = Image.FromStream(fs1)
+                    Dim img0 As Image = Picold.Image
+                    Picold.Image = New Bitmap(img1)
+                    If img0 IsNot Nothing Then img0.Dispose()
+                    img1.Dispose()
                     fs1.Dispose()
                 End If
                 Timer1.Enabled = False
@@ -566,7 +572,9 @@ Partial Public Class Form1
                 If addphot.Last <> Path.DirectorySeparatorChar Then
                     addphot += Path.DirectorySeparatorChar
                 End If
+                Dim img0 As Image = Picold.Image
                 Picold.Image = Image.FromFile(addphot.Trim + "nopho.jpg")
+                If img0 IsNot Nothing Then img0.Dispose()
             End If
         Catch ex As Exception
 
@@ -627,9 +635,9 @@ Partial Public Class Form1
 
         Try
 
-            ' If the dialog is cancelled, myotb is empty and the copy fails. A target that already
-            ' exists also fails, because File.Copy does not overwrite. Either way the catch ends
-            ' the export without a message.
+            ' If the dialog is cancelled, myotb is empty and the copy fails, and the catch ends
+            ' the export without a message. A target that already exists also fails, because
+            ' File.Copy does not overwrite; that failure, like any later one, is shown.
             File.Copy(myxtb, myotb)
             SQLstr = ""
             bmurl = "Data Source=" & myotb
@@ -648,6 +656,7 @@ Partial Public Class Form1
             cXS.Close()
             mycXS.Dispose()
         Catch ex As Exception
+            If myotb <> "" Then MsgBox(ex.Message)
             Exit Sub
         Finally
             If Not cXS Is Nothing AndAlso cXS.State = ConnectionState.Open Then
@@ -694,6 +703,7 @@ Partial Public Class Form1
             Butopencam.Enabled = False
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

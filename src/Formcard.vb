@@ -125,6 +125,7 @@ Public Class Formcard
                 Dim bitMap2 As Bitmap = New Bitmap(102, 126, Imaging.PixelFormat.Format24bppRgb)
                 Dim flg As Graphics = System.Drawing.Graphics.FromImage(bitMap2)
                 flg.DrawImage(bitMap1, 0, 0, 102, 126)
+                If Pic.Image IsNot Nothing Then Pic.Image.Dispose()
                 Pic.Image = bitMap2
                 flg.Dispose()
                 bitMap1.Dispose()
@@ -241,6 +242,7 @@ Public Class Formcard
         AgencyBox.Text = ""
         ExpireBox1.Text = ""
         ExpireBox2.Text = ""
+        Butcardlr.Enabled = False
         Form1.Butsav.Enabled = True
     End Sub
 
