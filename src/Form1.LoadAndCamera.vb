@@ -198,7 +198,6 @@ Partial Public Class Form1
         ' Drawing into a new 24bpp bitmap lets text be stamped even when the captured file has an
         ' indexed pixel format, which Graphics.FromImage does not accept.
         Dim bm As New Bitmap(oldbm.Width, oldbm.Height, PixelFormat.Format24bppRgb)
-        Dim ua As System.IO.FileStream
         Dim g As Graphics = Graphics.FromImage(bm)
         g.DrawImage(oldbm, 0, 0)
         If GetSetting("sigest", bmhstr, zhdyeir, "") = dfrtggdeg("dej$#gk*rf") Then

@@ -237,7 +237,7 @@ Partial Public Class Form1
         Try
             If Comm Then
                 Try
-                    Dim yz = CloseComm(CommPort)
+                    CloseComm(CommPort)
                 Catch ex As Exception
 
                 End Try
@@ -615,7 +615,6 @@ Partial Public Class Form1
     Private Sub dbcopy()
         Dim mycXS As SqliteCommand
         Dim myadd, bmurl, myxtb, myotb As String
-        Dim SQLstr As String
         Dim cXS As SqliteConnection
         myxtb = "" '原来的数据库
         myotb = "" '后来的数据库
@@ -639,7 +638,6 @@ Partial Public Class Form1
             ' the export without a message. A target that already exists also fails, because
             ' File.Copy does not overwrite; that failure, like any later one, is shown.
             File.Copy(myxtb, myotb)
-            SQLstr = ""
             bmurl = "Data Source=" & myotb
             cXS = New SqliteConnection(bmurl)
 
@@ -647,11 +645,11 @@ Partial Public Class Form1
 
             myadd = "Drop table setable"
             mycXS = New SqliteCommand(myadd, cXS)
-            Dim iaa As Integer = mycXS.ExecuteNonQuery
+            mycXS.ExecuteNonQuery()
 
             myadd = "Drop table bmtb"
             mycXS = New SqliteCommand(myadd, cXS)
-            iaa = mycXS.ExecuteNonQuery
+            mycXS.ExecuteNonQuery()
 
             cXS.Close()
             mycXS.Dispose()
@@ -726,9 +724,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Butbjok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butbjok.Click
-        Dim dw As Long, dh As Long
-        dw = Screen.PrimaryScreen.Bounds.Width.ToString
-        dh = Screen.PrimaryScreen.Bounds.Height.ToString
         Dim w3, h3, w2, h2, w1, h1 As Integer
         w3 = Val(TextBox1.Text)
         h3 = Val(TextBox2.Text)

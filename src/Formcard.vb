@@ -15,7 +15,7 @@ Public Class Formcard
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         If Comm Then
             Try
-                Dim ret As Object = CloseComm(CommPort)
+                CloseComm(CommPort)
                 InitCommand.Enabled = False
                 Button2.Enabled = False
                 Button1.Enabled = True
@@ -27,10 +27,10 @@ Public Class Formcard
         Comm = False
         ' Tries ports 1001 to 1016 in order and keeps the first one that opens. Comm stays False
         ' if none opens, and the buttons above rely on that flag.
-        For i As Object = 1001 To 1016 Step 1
-            If InitComm(CInt(i)) Then
+        For i As Integer = 1001 To 1016 Step 1
+            If InitComm(i) Then
                 Comm = True
-                CommPort = CInt(i)
+                CommPort = i
                 StateLabel.Text = "成功打开端口！"
                 Exit For
             End If
@@ -101,11 +101,6 @@ Public Class Formcard
                 AddrBox.Text = Trim(Address)
                 CodeBox.Text = Trim(Code)
                 AgencyBox.Text = Trim(Agency)
-                Dim Expirestr1 As String
-                Dim Expirestr2 As String
-                Expirestr1 = ExpireStart.Trim + "*" + ExpireEnd.Trim
-                Expirestr2 = ExpireStart + "年" + ExpireEnd
-
                 ExpireBox1.Text = Mid(Trim(ExpireStart), 1, 4) + "-" + Mid(Trim(ExpireStart), 5, 2) + "-" + Mid(Trim(ExpireStart), 7, 2)
                 ExpireBox2.Text = Mid(Trim(ExpireEnd), 1, 4) + "-" + Mid(Trim(ExpireEnd), 5, 2) + "-" + Mid(Trim(ExpireEnd), 7, 2)
                 ' An end date of "长期" is not a date; Mid slicing would turn it into "长期--", so it
@@ -260,9 +255,7 @@ Public Class Formcard
         If LRSZ = "" Then Exit Sub
 
         Dim strarr() As String
-        Dim Separator(0) As Char
-        Separator(0) = CType(",", Char)
-        strarr = LRSZ.Split(Separator)
+        strarr = LRSZ.Split(","c)
         ' Val turns a non-numeric part into 0, which means no fill. If there are too few parts or
         ' an index is too large because the grid has fewer columns, the fields that follow are
         ' left as they are.
