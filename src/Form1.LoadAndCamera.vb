@@ -11,7 +11,7 @@ Partial Public Class Form1
         Handles MyBase.Load
         Call gedueflr()
         Try
-            Call xiycg()  '先读初始设置
+            Call dbset()  '先读初始设置
             ' Both names are read from the bmtb row whose [当前] is 1.
             actable = GetScalar("select [表名] from bmtb where [当前]=1")
             acbm = GetScalar("select [报名表名] from bmtb where [当前]=1")
@@ -142,7 +142,7 @@ Partial Public Class Form1
             MsgBox(ex.Message)
             Exit Sub
         End Try
-        oldfphat = mypathfile
+        oldfpath = mypathfile
         Timer1.Enabled = True
         ' Radfs1 jumps straight to row lrow; otherwise rac moves one row forward and stops at
         ' lrow.

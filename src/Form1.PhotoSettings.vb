@@ -553,9 +553,9 @@ Partial Public Class Form1
             ' Keeps polling until the previous photo file exists. Until then the placeholder
             ' nopho.jpg from the startup folder is shown on each tick, and errors are ignored so
             ' the timer keeps running.
-            If File.Exists(oldfphat) Then
-                If oldfphat <> "" Then
-                    Dim fs1 As FileStream = New FileStream(oldfphat, FileMode.Open, FileAccess.Read)
+            If File.Exists(oldfpath) Then
+                If oldfpath <> "" Then
+                    Dim fs1 As FileStream = New FileStream(oldfpath, FileMode.Open, FileAccess.Read)
                     ' An image from a stream needs the stream while it lives, so Picold gets a copy
                     ' and both are released, leaving the file free.
                     Dim img1 As Image = Image.FromStream(fs1)

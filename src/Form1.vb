@@ -46,7 +46,7 @@ Partial Public Class Form1
     ''' </summary>
     Dim EnableDrag As Boolean = False
     Dim oldpoint As Point
-    Dim newpiont As Point
+    Dim newpoint As Point
     Dim wl As Single = 1
     Dim hl As Single = 1
     Dim rew As Integer
@@ -78,7 +78,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Holds a previous path value between calls and stays Nothing until first assigned.
     ''' </summary>
-    Dim oldfphat As String
+    Dim oldfpath As String
 
     ''' <summary>
     ''' InitializeComponent must run before anything else in the constructor. Until it does, every

@@ -51,7 +51,7 @@ Module Module2
     ''' <summary>
     ''' 初始设置：数据库 bmzxdb.MDB 在程序目录下。
     ''' </summary>
-    Public Sub xiycg()
+    Public Sub dbset()
         ClassDB.constr = "Data Source=" & IO.Path.Combine(Application.StartupPath, "bmzxdb.MDB")
     End Sub
 
