@@ -202,13 +202,11 @@ Partial Public Class Form1
         g.DrawImage(oldbm, 0, 0)
         If GetSetting("sigest", bmhstr, zhdyeir, "") = dfrtggdeg("dej$#gk*rf") Then
             If Chetex.Checked Then
-                Dim x As Integer = Val(Textop.Text)
-                Dim y As Integer = Val(Texleft.Text)
+                Dim x As Integer = Val(Texleft.Text)
+                Dim y As Integer = Val(Textop.Text)
                 Dim f As Font = Butf.Font
                 Dim b As SolidBrush = New SolidBrush(Butf.ForeColor)
-                ' DrawString takes x then y, so Texleft gives the horizontal offset and Textop the
-                ' vertical one.
-                g.DrawString(zptext, f, b, y, x)
+                g.DrawString(zptext, f, b, x, y)
                 b.Dispose()
             End If
         Else

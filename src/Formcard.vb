@@ -176,53 +176,53 @@ Public Class Formcard
     Private Sub Butcardlr_Click(sender As System.Object, e As System.EventArgs) Handles Butcardlr.Click
         ' Index 0 (no fill) and -1 (nothing chosen) skip a field. A chosen index i writes to
         ' Grid2.Cell(i, 2).
-        Dim Row As Integer = 2, Col As Integer = 0
+        Dim Col As Integer = 2
         Dim CombSelectedIndex As Integer = 0
         With Form1.Grid2
             CombSelectedIndex = ComName.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = NameBox.Text
+                .Cell(CombSelectedIndex, Col).Text = NameBox.Text
             End If
 
             CombSelectedIndex = ComSex.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = SexBox.Text
+                .Cell(CombSelectedIndex, Col).Text = SexBox.Text
             End If
 
             CombSelectedIndex = ComFolk.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = FolkBox.Text
+                .Cell(CombSelectedIndex, Col).Text = FolkBox.Text
             End If
 
             CombSelectedIndex = ComBirthYear.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = BirthYearBox.Text
+                .Cell(CombSelectedIndex, Col).Text = BirthYearBox.Text
             End If
 
             CombSelectedIndex = ComAddr.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = AddrBox.Text
+                .Cell(CombSelectedIndex, Col).Text = AddrBox.Text
             End If
 
             CombSelectedIndex = ComCode.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = CodeBox.Text
+                .Cell(CombSelectedIndex, Col).Text = CodeBox.Text
             End If
 
 
             CombSelectedIndex = ComAgency.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = AgencyBox.Text
+                .Cell(CombSelectedIndex, Col).Text = AgencyBox.Text
             End If
 
             CombSelectedIndex = ComExpire1.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = ExpireBox1.Text
+                .Cell(CombSelectedIndex, Col).Text = ExpireBox1.Text
             End If
 
             CombSelectedIndex = ComExpire.SelectedIndex
             If CombSelectedIndex > 0 Then
-                .Cell(CombSelectedIndex + Col, Row).Text = ExpireBox2.Text
+                .Cell(CombSelectedIndex, Col).Text = ExpireBox2.Text
             End If
         End With
         ' The form is hidden, not closed, so the mapping choices remain; the boxes are cleared so
